@@ -273,6 +273,20 @@ Public Class FrmMain
         StageLevel = 0
     End Sub
 
+    ''' <summary>
+    ''' Makes a maze of StageLevel + 4 rooms a side for StageLevel and waits in Pause for the first
+    ''' press. RoomSize is 512 \ count, so the right and bottom edge lines fall on pixel 512 or before.
+    ''' </summary>
+    Private Sub Start()
+        MazeSize = New Size(StageLevel + 4, StageLevel + 4)
+        RoomSize = New Size(512 \ MazeSize.Width, 512 \ MazeSize.Height)
+        RoomData = MazeMaker.Make(MazeSize)
+        NowRoom = New Point(0, 0)
+        NowCurcor = New Point(RoomSize.Width \ 2, RoomSize.Height \ 2)
+        Maze_Draw()
+        GameStatus = GameStatusNo.Pause
+    End Sub
+
     Private Sub Maze_Draw()
         ScreenGrp.Grp.Clear(Color.Black)
 
