@@ -79,7 +79,6 @@ Partial Class FrmMain
         Me.StatusStrip1.Size = New System.Drawing.Size(292, 22)
         Me.StatusStrip1.TabIndex = 1
         Me.StatusStrip1.Text = "StatusStrip1"
-        Me.StatusStrip1.Visible = False
         '
         'tsslLevel
         '

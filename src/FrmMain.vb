@@ -121,6 +121,7 @@ Public Class FrmMain
                     If StageLevel > 14 Then
                         StageLevel = 0
                     End If
+                    LevelShow()
 
                 Case GameStatusNo.GameOver
                     Clip_Off()
@@ -271,6 +272,7 @@ Public Class FrmMain
         End With
         MazeCopyToolStripMenuItem.Enabled = False
         StageLevel = 0
+        LevelShow()
     End Sub
 
     ''' <summary>
@@ -334,6 +336,7 @@ Public Class FrmMain
         End If
     End Sub
     Private Sub LevelShow()
+        tsslLevel.Text = "Level " & StageLevel.ToString
     End Sub
     Private Sub ScreenView_On()
         ' The cursor goes back to the last traced point so the trail resumes without a jump.
