@@ -276,7 +276,7 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Makes a maze of StageLevel + 4 rooms a side for StageLevel and waits in Pause for the first
+    ''' Makes a maze of StageLevel + 4 rooms a side and waits in Pause for the first
     ''' press. RoomSize is 512 \ count, so the right and bottom edge lines fall on pixel 512 or before.
     ''' </summary>
     Private Sub Start()

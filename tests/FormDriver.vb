@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Opens FrmMain as the program shows it and raises its controls' events, so that the form's own
-''' handlers run. Private fields are read through reflection.
+''' handlers run. Private fields are read and set through reflection.
 ''' </summary>
 Module FormDriver
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
