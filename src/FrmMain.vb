@@ -221,24 +221,28 @@ Public Class FrmMain
                     e.Graphics.FillPath(Brushes.Black, HumanMask)
                 End If
             Case GameStatusNo.Pause
-                With e.Graphics
-                    .TranslateTransform(0, 32)
-                    ' The transform doubles the text height at y 32. ResetTransform must follow
-                    ' before anything else is drawn.
-                    .ScaleTransform(1, 2)
-                    .DrawString("Level " & StageLevel.ToString, New Font("ＭＳ ゴシック", 48, FontStyle.Bold), Brushes.White, CenterX, 0, sf)
-                    .ResetTransform()
+                Using LevelFont As New Font("ＭＳ ゴシック", 48, FontStyle.Bold), DragFont As New Font("ＭＳ ゴシック", 24, FontStyle.Italic), GaugeFamily As New FontFamily("ＭＳ ゴシック"), GaugeBrush As New SolidBrush(Color.FromArgb(&H0))
+                    With e.Graphics
+                        .TranslateTransform(0, 32)
+                        ' The transform doubles the text height at y 32. ResetTransform must follow
+                        ' before anything else is drawn.
+                        .ScaleTransform(1, 2)
+                        .DrawString("Level " & StageLevel.ToString, LevelFont, Brushes.White, CenterX, 0, sf)
+                        .ResetTransform()
 
-                    'レベルゲージ
-                    'こっちのほうがカスタマイズしやすい
-                    Dim sf3 As New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
-                    Dim levelrabel As New Drawing2D.GraphicsPath
-                    levelrabel.AddString(MaskLevel.ToString, New FontFamily("ＭＳ ゴシック"), 7, 24, New Point(355, 92), sf3)
-                    ' ARGB 0 is fully transparent, so only the orange outline is visible.
-                    e.Graphics.FillPath(New SolidBrush(Color.FromArgb(&H0)), levelrabel)
-                    e.Graphics.DrawPath(Pens.Orange, levelrabel)
-                    .DrawString("「ドラッグ」で遊ぶ", New Font("ＭＳ ゴシック", 24, FontStyle.Italic), Brushes.White, CenterX, 192, sf)
-                End With
+                        'レベルゲージ
+                        'こっちのほうがカスタマイズしやすい
+                        Using sf3 As New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+                            Using levelrabel As New Drawing2D.GraphicsPath
+                                levelrabel.AddString(MaskLevel.ToString, GaugeFamily, 7, 24, New Point(355, 92), sf3)
+                                ' ARGB 0 is fully transparent, so only the orange outline is visible.
+                                e.Graphics.FillPath(GaugeBrush, levelrabel)
+                                e.Graphics.DrawPath(Pens.Orange, levelrabel)
+                            End Using
+                        End Using
+                        .DrawString("「ドラッグ」で遊ぶ", DragFont, Brushes.White, CenterX, 192, sf)
+                    End With
+                End Using
             Case GameStatusNo.Clear
                 ' An alpha of 80 makes the text see-through; 255 makes it opaque.
                 Dim Alfa As Integer = CInt(IIf(AlphaFlag, 80, 255))
