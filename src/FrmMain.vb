@@ -34,7 +34,7 @@ Public Class FrmMain
         Public Grp As Graphics
     End Structure
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '画面サイズに関する約束
         With Me
             ' The PicScreen client area becomes 513 by 513; the bitmaps below take their size from
@@ -369,7 +369,7 @@ Public Class FrmMain
         tmrSign.Enabled = False
     End Sub
 
-    Private Sub ScreenShotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MazeCopyToolStripMenuItem.Click
+    Private Sub MazeCopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MazeCopyToolStripMenuItem.Click
         Clipboard.SetImage(ScreenGrp.Bmp)
     End Sub
 End Class
