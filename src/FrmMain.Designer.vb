@@ -31,7 +31,7 @@ Partial Class FrmMain
         Me.tmrSign = New System.Windows.Forms.Timer(Me.components)
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.tsslLevel = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.tsslPosotion = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.tsslPosition = New System.Windows.Forms.ToolStripStatusLabel()
         Me.tsslScreenView = New System.Windows.Forms.ToolStripStatusLabel()
         Me.tsslClip = New System.Windows.Forms.ToolStripStatusLabel()
         Me.lstLevel = New System.Windows.Forms.ListBox()
@@ -73,7 +73,7 @@ Partial Class FrmMain
         '
         'StatusStrip1
         '
-        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslLevel, Me.tsslPosotion, Me.tsslScreenView, Me.tsslClip})
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslLevel, Me.tsslPosition, Me.tsslScreenView, Me.tsslClip})
         Me.StatusStrip1.Location = New System.Drawing.Point(0, 244)
         Me.StatusStrip1.Name = "StatusStrip1"
         Me.StatusStrip1.Size = New System.Drawing.Size(292, 22)
@@ -91,16 +91,16 @@ Partial Class FrmMain
         Me.tsslLevel.Size = New System.Drawing.Size(44, 17)
         Me.tsslLevel.Text = "Level"
         '
-        'tsslPosotion
+        'tsslPosition
         '
-        Me.tsslPosotion.BorderSides = CType((((System.Windows.Forms.ToolStripStatusLabelBorderSides.Left Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Top) _
+        Me.tsslPosition.BorderSides = CType((((System.Windows.Forms.ToolStripStatusLabelBorderSides.Left Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Top) _
             Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Right) _
             Or System.Windows.Forms.ToolStripStatusLabelBorderSides.Bottom), System.Windows.Forms.ToolStripStatusLabelBorderSides)
-        Me.tsslPosotion.BorderStyle = System.Windows.Forms.Border3DStyle.Sunken
-        Me.tsslPosotion.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.tsslPosotion.Name = "tsslPosotion"
-        Me.tsslPosotion.Size = New System.Drawing.Size(57, 17)
-        Me.tsslPosotion.Text = "Position"
+        Me.tsslPosition.BorderStyle = System.Windows.Forms.Border3DStyle.Sunken
+        Me.tsslPosition.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.tsslPosition.Name = "tsslPosition"
+        Me.tsslPosition.Size = New System.Drawing.Size(57, 17)
+        Me.tsslPosition.Text = "Position"
         '
         'tsslScreenView
         '
@@ -166,7 +166,7 @@ Partial Class FrmMain
     Friend WithEvents tmrSign As System.Windows.Forms.Timer
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents tsslLevel As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents tsslPosotion As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsslPosition As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tsslScreenView As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tsslClip As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lstLevel As System.Windows.Forms.ListBox

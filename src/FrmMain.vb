@@ -8,7 +8,7 @@ Public Class FrmMain
     ''' <summary>
     ''' These are PicScreen client coordinates.
     ''' </summary>
-    Private NowCurcor As Point
+    Private NowCursor As Point
     ''' <summary>
     ''' These are room column and row indices, not pixels.
     ''' </summary>
@@ -133,22 +133,22 @@ Public Class FrmMain
     Private Sub PicScreen_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicScreen.MouseMove
         Select Case GameStatus
             Case GameStatusNo.Playing
-                Dim BeforePoint As Point = NowCurcor
-                NowCurcor = e.Location
-                If NowCurcor <> BeforePoint Then
+                Dim BeforePoint As Point = NowCursor
+                NowCursor = e.Location
+                If NowCursor <> BeforePoint Then
                     ' Drawing a line from the previous point keeps the trail continuous when the
                     ' mouse moves fast.
-                    FootPrintGrp.Grp.DrawLine(Pens.LimeGreen, BeforePoint, NowCurcor)
-                    If (NowCurcor.X <> BeforePoint.X) OrElse (NowCurcor.Y <> BeforePoint.Y) Then
+                    FootPrintGrp.Grp.DrawLine(Pens.LimeGreen, BeforePoint, NowCursor)
+                    If (NowCursor.X <> BeforePoint.X) OrElse (NowCursor.Y <> BeforePoint.Y) Then
                         '有効な座標が入力されたかどうか
-                        Dim P As New Point(NowCurcor.X - NowRoom.X * RoomSize.Width, NowCurcor.Y - NowRoom.Y * RoomSize.Height)
+                        Dim P As New Point(NowCursor.X - NowRoom.X * RoomSize.Width, NowCursor.Y - NowRoom.Y * RoomSize.Height)
                         ' P is the cursor relative to the current room's top-left corner; the new
                         ' point is judged against the room the cursor was in before this move.
                         If RoomData(NowRoom.X, NowRoom.Y).PassageCheck(P, RoomSize) Then
                             ' Int floors the division, so the room index follows the cursor. For
                             ' example, x 130 with room width 64 gives column 2.
-                            NowRoom.X = CInt(Int(CDbl(NowCurcor.X) / RoomSize.Width))
-                            NowRoom.Y = CInt(Int(CDbl(NowCurcor.Y) / RoomSize.Height))
+                            NowRoom.X = CInt(Int(CDbl(NowCursor.X) / RoomSize.Width))
+                            NowRoom.Y = CInt(Int(CDbl(NowCursor.Y) / RoomSize.Height))
                             ' Reaching the bottom-right room clears the stage.
                             If NowRoom = New Point(MazeSize.Width - 1, MazeSize.Height - 1) Then
                                 GameStatus = GameStatusNo.Clear
@@ -216,7 +216,7 @@ Public Class FrmMain
                         .AddRectangle(New Rectangle(New Point(0, 0), PicScreen.ClientSize))
                         ' MaskLevel is the radius in pixels of the visible circle, so Hard (64)
                         ' shows less than Normal (124); Eazy is 0 and skips the mask entirely.
-                        .AddEllipse(NowCurcor.X - MaskLevel, NowCurcor.Y - MaskLevel, MaskLevel * 2, MaskLevel * 2)
+                        .AddEllipse(NowCursor.X - MaskLevel, NowCursor.Y - MaskLevel, MaskLevel * 2, MaskLevel * 2)
                     End With
                     e.Graphics.FillPath(Brushes.Black, HumanMask)
                 End If
@@ -233,11 +233,11 @@ Public Class FrmMain
                         'レベルゲージ
                         'こっちのほうがカスタマイズしやすい
                         Using sf3 As New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
-                            Using levelrabel As New Drawing2D.GraphicsPath
-                                levelrabel.AddString(MaskLevel.ToString, GaugeFamily, 7, 24, New Point(355, 92), sf3)
+                            Using levellabel As New Drawing2D.GraphicsPath
+                                levellabel.AddString(MaskLevel.ToString, GaugeFamily, 7, 24, New Point(355, 92), sf3)
                                 ' ARGB 0 is fully transparent, so only the orange outline is visible.
-                                e.Graphics.FillPath(GaugeBrush, levelrabel)
-                                e.Graphics.DrawPath(Pens.Orange, levelrabel)
+                                e.Graphics.FillPath(GaugeBrush, levellabel)
+                                e.Graphics.DrawPath(Pens.Orange, levellabel)
                             End Using
                         End Using
                         .DrawString("「ドラッグ」で遊ぶ", DragFont, Brushes.White, CenterX, 192, sf)
@@ -245,17 +245,17 @@ Public Class FrmMain
                 End Using
             Case GameStatusNo.Clear
                 ' An alpha of 80 makes the text see-through; 255 makes it opaque.
-                Dim Alfa As Integer = CInt(IIf(AlphaFlag, 80, 255))
-                e.Graphics.DrawString("クリア！！", New Font("ＭＳ ゴシック", 48, FontStyle.Bold), New SolidBrush(Color.FromArgb(Alfa, Color.Pink)), CenterX, 16, sf)
-                e.Graphics.DrawString("「クリック」で次へ進む", New Font("ＭＳ ゴシック", 24, FontStyle.Italic), New SolidBrush(Color.FromArgb(Alfa, Color.White)), CenterX, 112, sf)
+                Dim Alpha As Integer = CInt(IIf(AlphaFlag, 80, 255))
+                e.Graphics.DrawString("クリア！！", New Font("ＭＳ ゴシック", 48, FontStyle.Bold), New SolidBrush(Color.FromArgb(Alpha, Color.Pink)), CenterX, 16, sf)
+                e.Graphics.DrawString("「クリック」で次へ進む", New Font("ＭＳ ゴシック", 24, FontStyle.Italic), New SolidBrush(Color.FromArgb(Alpha, Color.White)), CenterX, 112, sf)
             Case GameStatusNo.GameOver
-                Dim Alfa As Integer = CInt(IIf(AlphaFlag, 80, 255))
-                e.Graphics.DrawString("ゲーム オーバー", New Font("ＭＳ ゴシック", 48, FontStyle.Bold), New SolidBrush(Color.FromArgb(Alfa, Color.LightGray)), CenterX, 16, sf)
-                e.Graphics.DrawString("「クリック」でタイトルへ戻る", New Font("ＭＳ ゴシック", 24, FontStyle.Italic), New SolidBrush(Color.FromArgb(Alfa, Color.White)), CenterX, 112, sf)
+                Dim Alpha As Integer = CInt(IIf(AlphaFlag, 80, 255))
+                e.Graphics.DrawString("ゲーム オーバー", New Font("ＭＳ ゴシック", 48, FontStyle.Bold), New SolidBrush(Color.FromArgb(Alpha, Color.LightGray)), CenterX, 16, sf)
+                e.Graphics.DrawString("「クリック」でタイトルへ戻る", New Font("ＭＳ ゴシック", 24, FontStyle.Italic), New SolidBrush(Color.FromArgb(Alpha, Color.White)), CenterX, 112, sf)
         End Select
         'カーソルシグナル
         If tmrSign.Enabled Then
-            e.Graphics.DrawEllipse(Pens.Yellow, NowCurcor.X - SignRadius, NowCurcor.Y - SignRadius, SignRadius * 2, SignRadius * 2)
+            e.Graphics.DrawEllipse(Pens.Yellow, NowCursor.X - SignRadius, NowCursor.Y - SignRadius, SignRadius * 2, SignRadius * 2)
         End If
     End Sub
 
@@ -288,7 +288,7 @@ Public Class FrmMain
         RoomSize = New Size(512 \ MazeSize.Width, 512 \ MazeSize.Height)
         RoomData = MazeMaker.Make(MazeSize)
         NowRoom = New Point(0, 0)
-        NowCurcor = New Point(RoomSize.Width \ 2, RoomSize.Height \ 2)
+        NowCursor = New Point(RoomSize.Width \ 2, RoomSize.Height \ 2)
         Maze_Draw()
         GameStatus = GameStatusNo.Pause
     End Sub
@@ -344,7 +344,7 @@ Public Class FrmMain
     End Sub
     Private Sub ScreenView_On()
         ' The cursor goes back to the last traced point so the trail resumes without a jump.
-        Cursor.Position = PicScreen.PointToScreen(NowCurcor)
+        Cursor.Position = PicScreen.PointToScreen(NowCursor)
         PicScreen.Image = ScreenGrp.Bmp
         '背景に見せかけたつもり
     End Sub

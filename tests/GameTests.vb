@@ -52,7 +52,7 @@ Public Class GameTests
                 Assert.False(f.lstLevel.Visible)
                 Assert.True(f.MazeCopyToolStripMenuItem.Enabled)
                 Assert.Equal(New Size(4, 4), Field(f, "MazeSize"))
-                Assert.Equal(New Point(64, 64), Field(f, "NowCurcor"))
+                Assert.Equal(New Point(64, 64), Field(f, "NowCursor"))
             End Using
         Next i
     End Sub
