@@ -147,8 +147,8 @@ Public Class FrmMain
                         If RoomData(NowRoom.X, NowRoom.Y).PassageCheck(P, RoomSize) Then
                             ' Int floors the division, so the room index follows the cursor. For
                             ' example, x 130 with room width 64 gives column 2.
-                            NowRoom.X = CInt(Int(CDbl(NowCursor.X) / RoomSize.Width))
-                            NowRoom.Y = CInt(Int(CDbl(NowCursor.Y) / RoomSize.Height))
+                            NowRoom.X = CInt(Int(NowCursor.X / RoomSize.Width))
+                            NowRoom.Y = CInt(Int(NowCursor.Y / RoomSize.Height))
                             ' Reaching the bottom-right room clears the stage.
                             If NowRoom = New Point(MazeSize.Width - 1, MazeSize.Height - 1) Then
                                 GameStatus = GameStatusNo.Clear
